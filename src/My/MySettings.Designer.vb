@@ -44,4 +44,13 @@ Namespace My
             End Get
         End Property
     End Class
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.StartupAdmin.My.MySettings
+            Get
+                Return Global.StartupAdmin.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
+

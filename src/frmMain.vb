@@ -479,10 +479,10 @@ Public Class frmMain
                 RemoveItemFromRegistry(sItemName, sItemLocation)
 
             Case Else
-                ' If File exists move it to Trash Folder
-                ' Else delete it from trash folder
-                If bKeepCopyInTrash AndAlso (File.Exists(sItemLocation & "\" & sItemName)) Then
-                    File.Move(sItemLocation & "\" & sItemName, m_sStartUpAdminTrashFolder & "\" & sItemName)
+                ' Keeping: if the file exists move it to Trash Folder, else its trash copy stays
+                ' Not keeping: delete it and its trash copy
+                If bKeepCopyInTrash Then
+                    If File.Exists(sItemLocation & "\" & sItemName) Then File.Move(sItemLocation & "\" & sItemName, m_sStartUpAdminTrashFolder & "\" & sItemName)
                 Else
 
                     ' File.Delete does not raise for a missing file, so both deletes run whether
@@ -545,6 +545,8 @@ Public Class frmMain
             Next
 
             If bKeepCopyInTrash Then
+                ' The Active view lists none of the history: add it, unchecked, so it is written again.
+                If txtViewType.SelectedIndex = ViewTypeEnum.Active Then LoadDisabledItems()
                 SaveDisabledItems()
             Else
                 ClearDisabledItems()

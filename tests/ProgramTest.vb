@@ -23,13 +23,15 @@ Public MustInherit Class ProgramTest
     ''' <summary>The texts of the message boxes shown, in order, and the button each one gets.</summary>
     Protected ReadOnly Boxes As New List(Of String)
     Protected Answer As DialogResult = DialogResult.OK
-    Private ReadOnly saved As New Dictionary(Of String, Object)
+    Private ReadOnly saved As New Dictionary(Of String, Dictionary(Of String, Object))
+    Private ReadOnly absent As New Dictionary(Of String, String)
 
     Protected Sub New()
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Temp)
         Directory.CreateDirectory(StartUpFolder)
         For Each keyName In {RunKey, SettingsKey}
-            saved(keyName) = If(CObj(FirstAbsentKey(keyName)), Snapshot(keyName))
+            absent(keyName) = FirstAbsentKey(keyName)
+            saved(keyName) = Snapshot(keyName)
         Next
         Using settings = Registry.CurrentUser.OpenSubKey(SettingsKey, True)
             For Each name In If(settings?.GetValueNames(), {})
@@ -40,20 +42,16 @@ Public MustInherit Class ProgramTest
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each pair In saved
-            If TypeOf pair.Value Is String Then
-                Registry.CurrentUser.DeleteSubKeyTree(CStr(pair.Value), False)
-                Continue For
-            End If
-            Dim values = CType(pair.Value, Dictionary(Of String, Object))
-            Using key = Registry.CurrentUser.OpenSubKey(pair.Key, True)
-                For Each name In key.GetValueNames().Except(values.Keys)
+        For Each keyName In saved.Keys
+            Using key = Registry.CurrentUser.CreateSubKey(keyName)
+                For Each name In key.GetValueNames().Except(saved(keyName).Keys)
                     key.DeleteValue(name)
                 Next
-                For Each value In values
+                For Each value In saved(keyName)
                     key.SetValue(value.Key, value.Value)
                 Next
             End Using
+            If absent(keyName) IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree(absent(keyName), False)
         Next
         File.Delete(HistoryFile)
         Directory.Delete(Temp, True)
@@ -71,6 +69,7 @@ Public MustInherit Class ProgramTest
 
     Private Shared Function Snapshot(ByVal keyName As String) As Dictionary(Of String, Object)
         Using key = Registry.CurrentUser.OpenSubKey(keyName)
+            If key Is Nothing Then Return New Dictionary(Of String, Object)
             Return key.GetValueNames().ToDictionary(Function(name) name, Function(name) key.GetValue(name))
         End Using
     End Function

@@ -44,6 +44,7 @@ Namespace My
             End Get
         End Property
     End Class
+
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
     Friend Module MySettingsProperty
         Friend ReadOnly Property Settings() As Global.StartupAdmin.My.MySettings
@@ -53,4 +54,3 @@ Namespace My
         End Property
     End Module
 End Namespace
-

@@ -14,19 +14,19 @@ Module modGeneral
       Private Structure SHELLEXECUTEINFO
         Dim cbSize As Integer
         Dim fMask As Integer
-        Dim hwnd As Integer
+        Dim hwnd As IntPtr
         Dim lpVerb As String
         Dim lpFile As String
         Dim lpParameters As String
         Dim lpDirectory As String
         Dim nShow As Integer
-        Dim hInstApp As Integer
-        Dim lpIDList As Integer
+        Dim hInstApp As IntPtr
+        Dim lpIDList As IntPtr
         Dim lpClass As String
-        Dim hkeyClass As Integer
+        Dim hkeyClass As IntPtr
         Dim dwHotKey As Integer
-        Dim hIcon As Integer
-        Dim hProcess As Integer
+        Dim hIcon As IntPtr
+        Dim hProcess As IntPtr
     End Structure
     Private Declare Function ShellExecuteEx Lib "shell32.dll" (ByRef lpExecInfo As SHELLEXECUTEINFO) As Integer
     ''' <summary>
@@ -41,7 +41,7 @@ Module modGeneral
             'Set info for desired action (show properties)
             Dim SEI As New SHELLEXECUTEINFO
             ' The shell uses cbSize to recognize which version of the structure it was given.
-            SEI.cbSize = Len(SEI)
+            SEI.cbSize = Marshal.SizeOf(SEI)
             SEI.lpFile = file
             SEI.lpVerb = propertiesVerb
             ' INVOKEIDLIST lets the shell run "properties", which is a context-menu verb rather

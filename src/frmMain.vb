@@ -193,9 +193,7 @@ Public Class frmMain
 
 
             sStartUpfolder = System.Environment.GetFolderPath(Environment.SpecialFolder.Startup)
-            ' For example, "C:\Users\<user>\...\Startup" becomes "C:\Users\All Users\...\Startup".
-            ' If the user name is not found in the path, both calls read the same folder.
-            sCommonStartUpFolder = Replace(sStartUpfolder, System.Environment.UserName, "All Users")
+            sCommonStartUpFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonStartup)
             LoadStartUpFoldersItems(sStartUpfolder, m_sGroupStartUp)
             ' Directory.GetFiles raises if the folder is absent. That jumps to the handler, but
             ' registry and per-user items are already listed by then.
@@ -321,6 +319,7 @@ Public Class frmMain
             ' Active entries start checked. Unchecking one marks it to be disabled on Save.
             item.Checked = True
         Next
+        RegKey.Close()
 
     End Sub
 

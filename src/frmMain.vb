@@ -585,6 +585,8 @@ Public Class frmMain
             Dim sName, sPath As String
 
             sPath = item.SubItems(1).Text
+            ' A quoted command, e.g. "C:\Program Files\App\tool.exe" /min, keeps only its quoted path.
+            If sPath.StartsWith("""") Then sPath = sPath.Split(""""c)(1)
             ' For example, "C:\App\tool.exe /min" gives the folder "C:\App".
             sName = Path.GetDirectoryName(sPath)
             sFile = GetFileNameWithoutArgs(sPath)
@@ -664,7 +666,10 @@ Public Class frmMain
         Try
             ' "C:\App\tool.exe" yields "tool", which is appended to the lookup address opened in
             ' the default browser.
-            sItemName = Path.GetFileNameWithoutExtension(Me.LIST.SelectedItems(0).SubItems(1).Text)
+            sItemName = Me.LIST.SelectedItems(0).SubItems(1).Text
+            ' A quoted command keeps only its quoted path, as in ShowItemProperties.
+            If sItemName.StartsWith("""") Then sItemName = sItemName.Split(""""c)(1)
+            sItemName = Path.GetFileNameWithoutExtension(sItemName)
             System.Diagnostics.Process.Start("http://www.processlibrary.com/directory/files/" & sItemName)
         Catch ex As Exception
             ShowError("FindProcessInformation", sItemName, ex.Message)

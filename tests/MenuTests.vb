@@ -6,7 +6,8 @@ Public Class MenuTests
     Inherits ProgramTest
 
     Public Sub New()
-        WriteHistory(RegistryItem("StartUpAdminTestR", "/opt/r --min"), StartUpItem("tool.sh", inTrash:=False))
+        WriteHistory(RegistryItem("StartUpAdminTestR", "/opt/r --min"), StartUpItem("tool.sh", inTrash:=False),
+                     RegistryItem("StartUpAdminTestQ", """/opt/My Apps/q.exe"" /min"))
     End Sub
 
     ''' <summary>Shows the menu over the list, as a right click does, and closes it again.</summary>
@@ -76,6 +77,17 @@ Public Class MenuTests
                 window.mnuShowItemProperties.PerformClick()
             End Sub)
         Assert.Contains("Cannot open properties dialog for this item", Boxes.Last())
+    End Sub
+
+    <Fact>
+    Public Sub FindProcessInformationLooksUpTheQuotedProgram()
+        ' This Mono cannot open the address, so the program's error box shows the name it looked up.
+        RunProgram(
+            Sub(window)
+                SelectItem(window, "StartUpAdminTestQ")
+                window.mnuFindProcessInformation.PerformClick()
+            End Sub)
+        Assert.Contains("(q)", Boxes.Last())
     End Sub
 
     <Fact>

@@ -582,15 +582,15 @@ Public Class frmMain
 
         Try
             item = LIST.SelectedItems(0)
-            Dim sName, sPath As String
+            Dim sFolder, sPath As String
 
             sPath = item.SubItems(1).Text
             ' A quoted command, e.g. "C:\Program Files\App\tool.exe" /min, keeps only its quoted path.
             If sPath.StartsWith("""") Then sPath = sPath.Split(""""c)(1)
             ' For example, "C:\App\tool.exe /min" gives the folder "C:\App".
-            sName = Path.GetDirectoryName(sPath)
+            sFolder = Path.GetDirectoryName(sPath)
             sFile = GetFileNameWithoutArgs(sPath)
-            If Not ShowProperties(sName & "\" & sFile) Then
+            If Not ShowProperties(sFolder & "\" & sFile) Then
                 MsgBox("Cannot get properties for this item", MsgBoxStyle.Exclamation)
             End If
 
